@@ -8,7 +8,7 @@ Module Till
         J2.oApp = frmTill
 
         ' One "number;value" line a voucher: the number as 12 digits, the value in invariant format.
-        Dim oVouchers = File.ReadAllLines(Path.Combine(sDataFolder, "vouchers.txt")).Where(Function(s) s.Contains(";")).Select(Function(s) s.Split(";"c)).ToDictionary(Function(a) a(0).Trim, Function(a) Decimal.Parse(a(1), Globalization.CultureInfo.InvariantCulture))
+        Dim oVouchers = File.ReadAllLines(Path.Combine(sDataFolder, "vouchers.txt")).Select(Function(s) s.Split(";"c)).ToDictionary(Function(a) a(0), Function(a) Decimal.Parse(a(1), Globalization.CultureInfo.InvariantCulture))
 
         Dim oPI As New PI
         oPI.GetVoucherValueByVoucherNumber =
