@@ -12,11 +12,10 @@ Public Class ucVouchers
 
     Private ReadOnly Property FormatString
         Get
-            Dim sFormat As String = "#,##0{0}"
             ' DecimalPlaces of 2 gives "#,##0.00", so 1234.5 prints as "1,234.50". Zero or a
             ' negative count gives "#,##0" with no decimal point.
             Dim sDecimalPlaces = If(DecimalPlaces <= 0, "", New StringBuilder(".").Insert(1, "0", DecimalPlaces))
-            Return String.Format(sFormat, sDecimalPlaces)
+            Return String.Format("#,##0{0}", sDecimalPlaces)
         End Get
     End Property
 
@@ -194,8 +193,7 @@ Public Class ucVouchers
             lblMessage.Text = "Trying to get voucher details ..."
 
             ' TenderedOption must also implement iVouchers.
-            Dim oPI = DirectCast(TenderedOption, iVouchers)
-            Dim oAmount = oPI.GetVoucherValueByVoucherNumber.Invoke(sVoucherNumber)
+            Dim oAmount = DirectCast(TenderedOption, iVouchers).GetVoucherValueByVoucherNumber.Invoke(sVoucherNumber)
             ' A missing amount leaves TenderedAmount and the inputs untouched, so another number
             ' can be tried. Item2 is shown in both cases.
             If oAmount.Item1 IsNot Nothing Then
